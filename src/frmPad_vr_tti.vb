@@ -135,7 +135,7 @@ Public Class frmPadāvr̥tti
                 ' header row comes first.
                 For Each Col As DataColumn In dt.Columns : sw.Write(Col.ColumnName + "" & Chr(9) & "") : Next : sw.WriteLine()
                 For Each Row As DataRow In dt.Rows
-                    For Each val In Row.ItemArray : sw.Write(val.ToString & Chr(9) & "") : Next : sw.WriteLine()
+                    For Each val As Object In Row.ItemArray : sw.Write(val.ToString & Chr(9) & "") : Next : sw.WriteLine()
                 Next
             End Using
         End If
@@ -165,11 +165,11 @@ Public Class frmPadāvr̥tti
                     'If word not found - update AL and DT with word and word frequenvy is set to 1
                     alUniqeWords.Add(tempFile(i))
                     dt.Rows.Add()
-                    dt(dt.Rows.Count - 1)(0) = tempFile(i)
-                    dt(dt.Rows.Count - 1)(1) = 1
+                    dt.Rows(dt.Rows.Count - 1)(0) = tempFile(i)
+                    dt.Rows(dt.Rows.Count - 1)(1) = 1
                 Else '-----------------------------------If Word found in AL DT
                     'just update the DT word frequecy
-                    dt(j)(1) = Val(dt(j)(1)) + 1
+                    dt.Rows(j)(1) = Val(dt.Rows(j)(1)) + 1
                 End If
                 TokenCounter += 1
                 ' Updating only every 100 tokens keeps down the number of blocking Invoke calls to
