@@ -8,7 +8,7 @@ Public Class FormTests
 
     Private ReadOnly form As New frmPadāvr̥tti()
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-    Private ReadOnly dialogs As New List(Of String)
+    Private answered As Integer
     Private lockedWhileRunning As Boolean
     Private saved As String
 
@@ -46,7 +46,7 @@ Public Class FormTests
             Sub()
                 For Each dialog As Form In Application.OpenForms
                     If dialog IsNot form AndAlso dialog.AcceptButton IsNot Nothing Then
-                        dialogs.Add(dialog.Text)
+                        answered += 1
                         If TypeOf dialog.ActiveControl Is ComboBox Then dialog.ActiveControl.Text = chosen
                         dialog.AcceptButton.PerformClick()
                         Exit For
@@ -97,7 +97,7 @@ Public Class FormTests
         Dim empty = Path.Combine(folder, "empty")
         Directory.CreateDirectory(empty)
         Assert.Null(Count(empty))
-        Assert.Equal(2, dialogs.Count) ' the folder dialog, then the message
+        Assert.Equal(2, answered) ' the folder dialog, then the message
         Assert.Equal("|", Ctl("lblStatus").Text)
         Assert.True(Ctl("cmdBrowse").Enabled)
     End Sub
