@@ -6,6 +6,7 @@ Imports Padāvr̥tti
 Public Class FormTests
     Implements IDisposable
 
+    Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
     Private ReadOnly form As New frmPadāvr̥tti()
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private answered As Integer
@@ -30,11 +31,11 @@ Public Class FormTests
     End Function
 
     Private Function Member(name As String) As FieldInfo
-        Return GetType(frmPadāvr̥tti).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return GetType(frmPadāvr̥tti).GetField(name, Hidden)
     End Function
 
     Private Function Filter(name As String, text As String) As String
-        Return CStr(GetType(frmPadāvr̥tti).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {text}))
+        Return CStr(GetType(frmPadāvr̥tti).GetMethod(name, Hidden).Invoke(form, {text}))
     End Function
 
     ' Clicks Count with the path picked in its dialog; returns the output file's lines, or Nothing.
@@ -74,8 +75,8 @@ Public Class FormTests
     Public Sub StartOpensTheMainWindowWithItsResources()
         Dim app = GetType(frmPadāvr̥tti).Assembly.GetType("Padāvr.My.MyApplication")
         Dim started = Activator.CreateInstance(app, True)
-        app.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(started, Nothing)
-        Using main = CType(app.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(started), frmPadāvr̥tti)
+        app.GetMethod("OnCreateMainForm", Hidden).Invoke(started, Nothing)
+        Using main = CType(app.GetProperty("MainForm", Hidden).GetValue(started), frmPadāvr̥tti)
             main.Show()
             Assert.Equal("Padāvr̥tti: Word Frequency Counter", main.Text)
             Assert.NotNull(main.Icon)
@@ -160,8 +161,8 @@ Public Class FormTests
 
     <Fact>
     Public Sub EachHoverShowsTheNextSpellingOfTheNameAsTooltipTitle()
-        Dim hover = GetType(Control).GetMethod("OnMouseHover", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim tip = CType(GetType(frmPadāvr̥tti).GetProperty("ttp", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolTip)
+        Dim hover = GetType(Control).GetMethod("OnMouseHover", Hidden)
+        Dim tip = CType(GetType(frmPadāvr̥tti).GetProperty("ttp", Hidden).GetValue(form), ToolTip)
         Dim titles As New List(Of String)
         For Each name In {"cmdBrowse", "PictureBox1", "lblStatus", "txtFile", "rbSingleTextFile", "rbDirectory", "chkIgnorePunctuations", "chkExcludeRoman", "chkExcluedNumeral", "cmdBrowse", "txtFile", "lblStatus"}
             hover.Invoke(Ctl(name), {EventArgs.Empty})
