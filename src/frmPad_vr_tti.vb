@@ -43,8 +43,14 @@ Public Class frmPadāvr̥tti
                 txtFile.Text = dlg.SelectedPath
                 systemFolderPath = dlg.SelectedPath
 
-                txtfilelist = Directory.GetFiles(systemFolderPath, "*.txt", SearchOption.AllDirectories)
-                Dim xmlfilelist = Directory.GetFiles(systemFolderPath, "*.xml", SearchOption.AllDirectories)
+                Dim xmlfilelist As String()
+                Try
+                    txtfilelist = Directory.GetFiles(systemFolderPath, "*.txt", SearchOption.AllDirectories)
+                    xmlfilelist = Directory.GetFiles(systemFolderPath, "*.xml", SearchOption.AllDirectories)
+                Catch ex As UnauthorizedAccessException
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                    Exit Sub
+                End Try
 
                 ' The XML paths go after the TXT paths. The index uses the resized length.
                 ' Example: 3 txt and 2 xml give length 5, and the XML files land at 3 and 4.
@@ -110,8 +116,10 @@ Public Class frmPadāvr̥tti
     Private Sub bgw_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgw.DoWork
         Dim zfilecounter As Integer
         For zfilecounter = 0 To txtfilelist.Length - 1
-            Dim sr1 As StreamReader = File.OpenText(txtfilelist(zfilecounter))
-            Dim tempString As String = sr1.ReadToEnd().Trim()
+            Dim tempString As String
+            Using sr1 As StreamReader = File.OpenText(txtfilelist(zfilecounter))
+                tempString = sr1.ReadToEnd().Trim()
+            End Using
             tempString = Regex.Replace(tempString, "\s+", " ").Trim()
             ' Each filter deletes characters inside tokens, not just whole tokens. Example:
             ' "abc12" keeps "abc" and "well-known" becomes "wellknown".
@@ -142,8 +150,14 @@ Public Class frmPadāvr̥tti
 
         ' The trailing "Task Completed" is what re-enables the controls in lblStatus_TextChanged.
         ' Keep it as the last word.
-        SetLabelText_ThreadSafe(lblStatus, "Time Elapsed: " & (Now() - T1).ToString & "   |   " & vbCrLf & "Tokens counted: " & TokenCounter.ToString & "   |   " & vbCrLf & "Types Counted: " & alUniqeWords.Count.ToString & "   |   " & vbCrLf & "Output Saved at:" + Application.StartupPath + "\Padavritti-" + alUniqeWords.Count.ToString + "-" + TokenCounter.ToString + ".txt" + vbCrLf + "Task Completed")
+        SetLabelText_ThreadSafe(lblStatus, "Time Elapsed: " & (Now() - T1).ToString & "   |   " & vbCrLf & "Tokens counted: " & TokenCounter.ToString & "   |   " & vbCrLf & "Types Counted: " & alUniqeWords.Count.ToString & "   |   " & vbCrLf & If(dt.Rows.Count > 0, "Output Saved at:" + Application.StartupPath + "\Padavritti-" + alUniqeWords.Count.ToString + "-" + TokenCounter.ToString + ".txt", "No words counted, so no output saved") + vbCrLf + "Task Completed")
 
+    End Sub
+
+    Private Sub bgw_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgw.RunWorkerCompleted
+        ' A run that threw never set its final status. This text still ends with "Completed", so
+        ' lblStatus_TextChanged re-enables the controls.
+        If e.Error IsNot Nothing Then lblStatus.Text = "Error: " & e.Error.Message & vbCrLf & "Task Not Completed"
     End Sub
 
     Private Sub FrequecyCounter(ByVal txtFile As String)
@@ -407,8 +421,8 @@ Public Class frmPadāvr̥tti
 #End Region
 
     Private Sub lblStatus_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblStatus.TextChanged
-        ' This must match the final status text in bgw_DoWork. Progress updates never end with
-        ' "Completed", so the controls stay disabled until the run finishes.
+        ' This must match the final status text in bgw_DoWork and bgw_RunWorkerCompleted. Progress
+        ' updates never end with "Completed", so the controls stay disabled until the run finishes.
         If lblStatus.Text.EndsWith("Completed") Then
             chkExcludeRoman.Enabled = True
             chkExcluedNumeral.Enabled = True

@@ -109,6 +109,7 @@ Public Class FormTests
         Assert.Equal({"Word" & vbTab & "Frequency" & vbTab, "ಅ" & vbTab & "10" & vbTab, "ಮನೆ" & vbTab & "2" & vbTab, "ಊರು" & vbTab & "1" & vbTab},
                      Count(Path.Combine(folder, "a.txt"), singleFile:=True))
         Assert.EndsWith("\Padavritti-3-13.txt", saved)
+        File.Open(Path.Combine(folder, "a.txt"), FileMode.Open, FileAccess.Write, FileShare.None).Close() ' both runs closed their readers
     End Sub
 
     <Fact>
@@ -122,6 +123,18 @@ Public Class FormTests
         Assert.Contains("Output Saved at:" & Application.StartupPath & "\Padavritti-3-16.txt", status)
         Assert.EndsWith("Task Completed", status)
         Assert.True(Ctl("chkExcluedNumeral").Enabled And Ctl("rbSingleTextFile").Enabled And Ctl("cmdBrowse").Enabled)
+
+        Directory.CreateDirectory(saved) ' the output file cannot be written
+        Try
+            Assert.Null(Count(folder))
+        Finally
+            Directory.Delete(saved)
+        End Try
+        Assert.StartsWith("Error: ", Ctl("lblStatus").Text)
+        Assert.True(Ctl("cmdBrowse").Enabled)
+
+        File.WriteAllText(Path.Combine(folder, "d.txt"), "abc 12")
+        Assert.Null(Count(Path.Combine(folder, "d.txt"), singleFile:=True)) ' the filters leave no word, so nothing is saved
     End Sub
 
     <Fact>
