@@ -141,9 +141,9 @@ Public Class frmPadāvr̥tti
             Using sw As New StreamWriter(Application.StartupPath + "\Padavritti-" + alUniqeWords.Count.ToString + "-" + TokenCounter.ToString + ".txt")
                 ' Every field is followed by a tab, including the last field on each line. The
                 ' header row comes first.
-                For Each Col As DataColumn In dt.Columns : sw.Write(Col.ColumnName + "" & Chr(9) & "") : Next : sw.WriteLine()
+                For Each Col As DataColumn In dt.Columns : sw.Write(Col.ColumnName & vbTab) : Next : sw.WriteLine()
                 For Each Row As DataRow In dt.Rows
-                    For Each val As Object In Row.ItemArray : sw.Write(val.ToString & Chr(9) & "") : Next : sw.WriteLine()
+                    For Each val As Object In Row.ItemArray : sw.Write(val.ToString & vbTab) : Next : sw.WriteLine()
                 Next
             End Using
         End If
