@@ -23,7 +23,7 @@ Public Class frmPadāvr̥tti
     Dim T1 As Date
     Dim Dir As Boolean = True
     Dim title As String = "ಪದಾವೃತ್ತಿ|പദാവൃത്തി|পদাৱৃত্তি|पदावृत्ति|પદાવૃત્તિ|পদাবৃত্তি|பதாவருத்தி|ପଦାଵୃତ୍ତି|ਪਦਾਵ੍ਰੱਤਿ|పదావృత్తి|Padāvr̥tti"
-    Dim ttpTS As String() = title.Split(CChar("|"))
+    Dim ttpTS As String() = title.Split("|"c)
     Dim titleIndex As Short = 0
 #End Region
 
@@ -54,8 +54,7 @@ Public Class frmPadāvr̥tti
 
                 ' The XML paths go after the TXT paths. The index uses the resized length.
                 ' Example: 3 txt and 2 xml give length 5, and the XML files land at 3 and 4.
-                Dim newCapacity As Integer = txtfilelist.Length + xmlfilelist.Length
-                Array.Resize(Of String)(txtfilelist, newCapacity)
+                Array.Resize(txtfilelist, txtfilelist.Length + xmlfilelist.Length)
                 For i = 0 To xmlfilelist.Length - 1
                     txtfilelist(txtfilelist.Length - xmlfilelist.Length + i) = xmlfilelist(i)
                 Next
@@ -163,7 +162,7 @@ Public Class frmPadāvr̥tti
     Private Sub FrequecyCounter(ByVal txtFile As String)
         ' Splitting on a single space is enough only because every run of whitespace was already
         ' collapsed to one space.
-        Dim tempFile() As String = txtFile.Split(CChar(" "))
+        Dim tempFile() As String = txtFile.Split(" "c)
         Dim i As Integer, j As Integer
         For i = 0 To tempFile.Length - 1
             ' Empty strings come from an empty file, or from a token that the filters emptied,
