@@ -31,9 +31,9 @@ Public Class frmPadāvr̥tti
 
         ' The flags are copied here, on the UI thread, so the worker reads plain booleans and not
         ' the checkboxes.
-        If chkExcluedNumeral.Checked = True Then : NoNumeral = True : Else : NoNumeral = False : End If
-        If chkExcludeRoman.Checked = True Then : NoRoman = True : Else : NoRoman = False : End If
-        If chkIgnorePunctuations.Checked = True Then : NoPunc = True : Else : NoPunc = False : End If
+        NoNumeral = chkExcluedNumeral.Checked
+        NoRoman = chkExcludeRoman.Checked
+        NoPunc = chkIgnorePunctuations.Checked
 
         If rbDirectory.Checked = True Then
             Dim dlg As New FolderBrowserDialog()
